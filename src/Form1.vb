@@ -21,7 +21,7 @@ Public Class Form1
             SaveSetting(My.Application.Info.AssemblyName, "Settings", "WindowLeft", Me.Left)
             SaveSetting(My.Application.Info.AssemblyName, "Settings", "WindowTop", Me.Top)
             SaveSetting(My.Application.Info.AssemblyName, "Settings", "WindowWidth", Me.Width)
-            SaveSetting(My.Application.Info.AssemblyName, "Settings", "Windowheight", Me.Height)
+            SaveSetting(My.Application.Info.AssemblyName, "Settings", "WindowHeight", Me.Height)
         End If
     End Sub
 
@@ -29,9 +29,10 @@ Public Class Form1
         ' load user settings
 
         ControllerPort = GetSetting(My.Application.Info.AssemblyName, "Settings", "COM Port", "COM1")
-        DefaultLimit = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "Default Torque Limit", "COM2"))
+        DefaultLimit = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "Default Torque Limit", "200"))
 
         ' The current bounds are the defaults, so the first run keeps the designer size.
+        Me.StartPosition = FormStartPosition.Manual
         Me.Left = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "WindowLeft", Me.Left))
         Me.Top = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "WindowTop", Me.Top))
         Me.Width = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "WindowWidth", Me.Width))

@@ -385,6 +385,7 @@ Module Machine
         Loop
     End Sub
     Public K As Double
+    Public DPI As Integer
     ''' <summary>
     ''' Caps at 100 and scales to 0..65535. Example: 50 gives 32767.5, stored as 32768.
     ''' </summary>
@@ -498,7 +499,7 @@ Module Machine
         ' Waits for the reset count to take effect, then drops stale input so old frames are not
         ' parsed.
         Pause(500)
-        If SerialPort.IsOpen Then BUFFER = SerialPort.ReadExisting
+        If SerialPort.IsOpen AndAlso SerialPort.BytesToRead > 0 Then BUFFER = SerialPort.ReadExisting
         BUFFER = ""
 Error_Handler:
     End Sub
@@ -571,7 +572,7 @@ Error_Handler:
         Try
             If SerialPort Is Nothing Then OpenSerialPort(ControllerPort)
             If SerialPort Is Nothing Then Exit Sub
-            BUFFER &= SerialPort.ReadExisting()
+            If SerialPort.BytesToRead > 0 Then BUFFER &= SerialPort.ReadExisting()
             a = Split(BUFFER, "$")
             If UBound(a) >= 2 Then
                 BUFFER = "$" & a(UBound(a))

@@ -1,7 +1,8 @@
 Public Class fSettings
 
     Private Sub fSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Lists COM1 to COM99 whether or not the port exists.
+        ' Lists COM1 to COM99 whether or not the port exists. Load runs at every ShowDialog.
+        ComboBox1.Items.Clear()
         For i = 1 To 99
             ComboBox1.Items.Add("COM" & i)
         Next
