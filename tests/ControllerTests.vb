@@ -43,8 +43,13 @@ Public Class ControllerTests
     Sub StartRunsOnePassOfTheCycleAndStopEndsIt()
         Connect("0,100,100,2,0")
         Machine.SETPTATTEMPT = 0
+        ' Standby blinks START every 20 ticks; seven have passed.
+        Tick(3)
+        Assert.Equal(Drawing.Color.White, UI.btnSTART.BackColor)
+        Tick(10)
+        Assert.Equal(Drawing.Color.LightGreen, UI.btnSTART.BackColor)
         Down(UI.btnSTART)
-        Tick(6)
+        Tick(7)
         Assert.Equal("STOP", UI.btnSTART.Caption)
         Assert.Equal("Trying RH... Set Point=50", UI.btnStatus.Caption)
         Assert.Contains("0$E1$", Received())

@@ -10,6 +10,10 @@ Public Class StartTests
         Assert.Equal(UI.Width, UI.Gauge1.Width)
         Assert.Equal(UI.btnTorque.Bottom, UI.Gauge1.Top)
         Assert.Equal(UI.btnCount.Top, UI.Gauge1.Bottom)
+        ' No controller has answered: START does not leave standby.
+        Machine.MACHINEID = 0
+        Down(UI.btnSTART)
+        Assert.True(Machine.STANDBY)
     End Sub
 End Class
 
