@@ -32,6 +32,7 @@ Public Class Form1
         DefaultLimit = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "Default Torque Limit", "200"))
 
         ' The current bounds are the defaults, so the first run keeps the designer size.
+        ' Mono centres the window after Load unless the start position is manual.
         Me.StartPosition = FormStartPosition.Manual
         Me.Left = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "WindowLeft", Me.Left))
         Me.Top = CInt(GetSetting(My.Application.Info.AssemblyName, "Settings", "WindowTop", Me.Top))

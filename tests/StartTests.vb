@@ -72,6 +72,7 @@ Public Class SaveTests
         Main.SetBounds(10, 20, 300, 350)
         Press(UI.btnBack)
         Assert.Equal(Machine.TRQCHART, File.ReadAllText(Path.Combine(Environ("TEMP"), "trqchart.txt")))
+        File.Delete(Path.Combine(Environ("TEMP"), "trqchart.txt"))
         Assert.False(Main.Visible)
         Using again As New Form1()
             again.Show()

@@ -11,9 +11,9 @@ Module ControllerSim
     Const TRAVELMAX As Integer = 900
     Const STUCKMIN As Integer = -30
     Const STUCKMAX As Integer = 30
-    ' ADC units above ADC2: the load of a free turn and the load that breaks the stuck spot.
-    Const FREELOAD As Integer = 55
-    Const BREAKLOAD As Integer = 90
+    ' Torque of a free turn and torque that breaks the stuck spot.
+    Const FREETRQ As Integer = 40
+    Const BREAKTRQ As Integer = 110
     Dim ID As Integer = 2
     Dim POS As Integer
     Dim ZERO As Integer
@@ -63,14 +63,14 @@ Module ControllerSim
     ''' at a speed set by the flow. Reaching the L limit stalls it with status 1.
     ''' </summary>
     Sub Turn()
-        Dim need As Integer = FREELOAD
+        Dim need As Integer = Adc(FREETRQ)
         If DIR = 0 Or STATUS <> 3 Then Exit Sub
-        If POS > STUCKMIN And POS < STUCKMAX And Not FREED Then need = BREAKLOAD
+        If POS > STUCKMIN And POS < STUCKMAX And Not FREED Then need = Adc(BREAKTRQ)
         If (DIR = 1 And POS >= TRAVELMAX) Or (DIR = -1 And POS <= TRAVELMIN) Then need = Integer.MaxValue
         If LOAD < need Then
             LOAD = Math.Min(need, LOAD + 5 + CInt(PRESSURE / 13107))
         Else
-            LOAD = FREELOAD + CInt(Rnd() * 6) - 3
+            LOAD = Adc(FREETRQ) + CInt(Rnd() * 6) - 3
             POS += DIR * (1 + CInt(FLOW / 8192))
             If POS <= STUCKMIN Or POS >= STUCKMAX Then FREED = True
         End If
@@ -79,6 +79,16 @@ Module ControllerSim
             STATUS = 1
         End If
     End Sub
+
+    ''' <summary>ADC1 - ADC2 for a torque, in the scale that Machine.Run reads for this id.</summary>
+    Function Adc(ByVal trq As Integer) As Integer
+        Select Case ID
+            Case 3 : Return CInt(trq / 2.4)
+            Case 4 : Return CInt(trq / 1.68)
+            Case 5 : Return CInt(trq / 3)
+        End Select
+        Return trq \ 2 + 35
+    End Function
 
     Function Frame() As String
         Dim adc2 As Integer = 100 + CInt(Rnd() * 4) - 2
