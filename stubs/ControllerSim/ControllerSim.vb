@@ -64,7 +64,7 @@ Module ControllerSim
     ''' </summary>
     Sub Turn()
         Dim need As Integer = Adc(FREETRQ)
-        If DIR = 0 Or STATUS <> 3 Then Exit Sub
+        If STATUS <> 3 Then Exit Sub
         If POS > STUCKMIN And POS < STUCKMAX And Not FREED Then need = Adc(BREAKTRQ)
         If (DIR = 1 And POS >= TRAVELMAX) Or (DIR = -1 And POS <= TRAVELMIN) Then need = Integer.MaxValue
         If LOAD < need Then
@@ -92,9 +92,8 @@ Module ControllerSim
 
     Function Frame() As String
         Dim adc2 As Integer = 100 + CInt(Rnd() * 4) - 2
-        Dim adc1 As Integer = adc2
-        If DIR <> 0 Then adc1 = adc2 + LOAD
-        If ID = 1 Then Return (POS - ZERO) & "," & adc1 & "," & adc2 & "," & STATUS & "$"
-        Return (POS - ZERO) & "," & adc1 & "," & adc2 & "," & ID & "," & STATUS & "$"
+        Dim f As String = (POS - ZERO) & "," & (adc2 + LOAD) & "," & adc2 & ","
+        If ID <> 1 Then f &= ID & ","
+        Return f & STATUS & "$"
     End Function
 End Module
