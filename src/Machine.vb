@@ -199,6 +199,7 @@ Module Machine
             If ERRCODE Then
                 ALLSTOP()
                 STANDBY = True
+                Exit Sub
             End If
             If COUNTING And TRQ = 0 Then
                 TRQ = CInt((TRQ + (Rnd() * 15)))
@@ -432,7 +433,7 @@ Module Machine
                             SerialPort_Send("D1$D1$0$")
                         End If
                         SerialPort_Send("E1$")
-                        SerialPort.ReadExisting()
+                        If Not SerialPort Is Nothing AndAlso SerialPort.BytesToRead > 0 Then SerialPort.ReadExisting()
                     Case -1
                         If DIRCUR = 0 Then
                             SerialPort_Send("D1$0$")
@@ -442,7 +443,7 @@ Module Machine
                             SerialPort_Send("E1$E1$0$")
                         End If
                         SerialPort_Send("D1$")
-                        SerialPort.ReadExisting()
+                        If Not SerialPort Is Nothing AndAlso SerialPort.BytesToRead > 0 Then SerialPort.ReadExisting()
                 End Select
         End Select
         DIRCUR = d
@@ -559,6 +560,7 @@ Error_Handler:
         On Error Resume Next
         Dim fso As New System.IO.StreamReader(AppPath & "modes.dat")
         MODES = Split(fso.ReadToEnd(), vbCrLf)
+        fso.Close()
     End Sub
     Public BUFFER As String
     ''' <summary>

@@ -46,6 +46,8 @@ Module Settings
         fso.WriteLine("Version=" & Version)
         If Locked = True Then s = "True" Else s = "False"
         fso.WriteLine("Locked=" & s)
+        If LockValves = True Then s = "True" Else s = "False"
+        fso.WriteLine("LockValves=" & s)
         fso.WriteLine(OtherSettings)
         fso.Close()
     End Sub
@@ -76,6 +78,8 @@ Module Settings
                     Case "DefaultLimit" : DefaultLimit = Val(value)
                     Case "GPSSearchRadius" : GPSSearchRadius = value
                     Case "CompanyName" : CompanyName = value
+                    ' The version written is always the running one.
+                    Case "Version"
                     ' An exact, case-sensitive match with "True" is required, and anything else
                     ' sets False.
                     Case "Locked" : s = value : If StrComp(s, "True") = 0 Then Locked = True Else Locked = False
@@ -87,6 +91,7 @@ Module Settings
             Loop
             fso.Close()
         Catch
+            If Not fso Is Nothing Then fso.Close()
         End Try
     End Sub
 End Module

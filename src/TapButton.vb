@@ -23,6 +23,7 @@ Public Class TapButton
         End Get
         Set(ByVal value As String)
             Label2.Text = value
+            TapButton_Resize(Me, EventArgs.Empty)
         End Set
     End Property
 
@@ -60,6 +61,8 @@ Public Class TapButton
         End If
         If Value = "" Then
             Label2.Visible = False
+        Else
+            Label2.Visible = True
         End If
     End Sub
 

@@ -118,7 +118,9 @@ Public Class TurnGauge
         pnlRHMax.Left = _midPoint - (pnlRHMax.Width / 2)
         pnlPos.Left = _midPoint - (pnlPos.Width / 2)
 
-        Machine.DPI = 192
+        Using g As Graphics = Me.CreateGraphics()
+            Machine.DPI = g.DpiX
+        End Using
 
         If Machine.DPI >= 192 Then
             Dim newFont As New Font("Tahoma", 12, FontStyle.Regular)

@@ -10,6 +10,14 @@ Public Class ControllerTests
         Connect("0,100,100,2,0")
         Assert.Contains("0$R$", Received())
         Assert.Equal("Connected to ERV-750", UI.btnStatus.Caption)
+        ' A direction write that fails on machine 3 closes the port; later ticks open it again.
+        Send("0,100,100,3,0")
+        Tick()
+        Down(UI.btnSTART)
+        Machine.SerialPort.BaseStream.Close()
+        Tick(7)
+        Assert.True(Machine.SerialPort.IsOpen)
+        Assert.Equal("Connected to TM-7HD", UI.btnStatus.Caption)
     End Sub
 
     <Fact>
@@ -86,11 +94,16 @@ Public Class ControllerTests
 
     <Fact>
     Sub TransducerErrorAndInsufficientTorqueStopTheMachine()
-        Connect("0,10,10,3,3")
+        ' The error comes as a stall's stop ends, and that tick sends no next direction.
+        Connect("0,100,100,3,3")
         Down(UI.btnSTART)
-        Tick(6)
-        Send("0,10,10,3,3")
         Tick(7)
+        Send("0,100,100,3,1")
+        Tick()
+        Send("0,100,10,3,3")
+        Received()
+        Tick(6)
+        Assert.DoesNotContain("D1$", Received())
         Assert.True(Machine.STANDBY)
         Assert.Equal("TRANSDUCER ERROR", UI.Gauge1.Caption)
         ' A press with the error latched only clears it.

@@ -10,6 +10,13 @@ Public Class StartTests
         Assert.Equal(UI.Width, UI.Gauge1.Width)
         Assert.Equal(UI.btnTorque.Bottom, UI.Gauge1.Top)
         Assert.Equal(UI.btnCount.Top, UI.Gauge1.Bottom)
+        ' A value given to a button laid out without one shows under its caption.
+        Dim b As New TapButton With {.Value = ""}
+        UI.Controls.Add(b)
+        b.Height = 60
+        b.Value = "5"
+        Assert.True(b.Label2.Visible)
+        Assert.Equal(3, b.Label1.Top)
         ' No controller has answered: START does not leave standby.
         Machine.MACHINEID = 0
         Down(UI.btnSTART)
@@ -86,5 +93,30 @@ Public Class SaveTests
         Assert.Equal(1000, UI.Timer1.Interval)
         Raise(Main, "OnActivated", EventArgs.Empty)
         Assert.Equal(75, UI.Timer1.Interval)
+    End Sub
+End Class
+
+''' <summary>Parts from other versions that this panel does not use.</summary>
+Public Class KeptTests
+    Inherits Panel
+
+    <Fact>
+    Sub TurnGaugeTakesTheDisplaysDpi()
+        Dim g As New TurnGauge()
+        UI.Controls.Add(g)
+        g.ResizeControl()
+        Assert.Equal(96, Machine.DPI)
+        Assert.Equal(UI.Font.Size, g.lblZero.Font.Size)
+    End Sub
+
+    <Fact>
+    Sub SettingsFileKeepsLockValves()
+        Settings.GetAppPath()
+        File.WriteAllLines(Settings.AppPath & "settings.txt", {"[Settings]", "LockValves=True"})
+        Settings.GetSettings()
+        Settings.SaveSettings()
+        Dim lines As String() = File.ReadAllLines(Settings.AppPath & "settings.txt")
+        File.Delete(Settings.AppPath & "settings.txt")
+        Assert.Contains("LockValves=True", lines)
     End Sub
 End Class
