@@ -233,7 +233,7 @@ Public Class ControllerUI
 
         If Machine.STANDBY Then
             Machine.ALLSTOP()
-            Machine.CONTROLMODE = 10
+            Machine.CONTROLMODE = Machine.CM_FORWARD
         End If
     End Sub
 
@@ -272,7 +272,7 @@ Public Class ControllerUI
         End Select
 
         Machine.SETPTCOUNT = Machine.COUNT
-        Machine.CONTROLMODE = 10
+        Machine.CONTROLMODE = Machine.CM_FORWARD
     End Sub
 
     Private Sub btnHighest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHighest.Click
@@ -389,7 +389,7 @@ Public Class ControllerUI
     Private Sub btnJogLH_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnJogLH.MouseDown
         Machine.DIRCUR = -1
         ' Jogging runs only while the button is held. MouseUp stops the machine.
-        Machine.CONTROLMODE = 30
+        Machine.CONTROLMODE = Machine.CM_JOG
         Machine.STANDBY = False
         btnJogRH.Enabled = True
     End Sub
@@ -397,7 +397,7 @@ Public Class ControllerUI
     Private Sub btnJogLH_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnJogLH.MouseUp
         Gauge1.Caption = ""
         Machine.ALLSTOP()
-        Machine.CONTROLMODE = 10
+        Machine.CONTROLMODE = Machine.CM_FORWARD
         Machine.STANDBY = True
         ' JOGCOUNT is the net number of jogs (RH +1, LH -1). Once it passes ±2, that direction is
         ' disabled until the opposite jog or START re-enables it. For example, three RH jogs make
@@ -410,7 +410,7 @@ Public Class ControllerUI
 
     Private Sub btnJogRH_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnJogRH.MouseDown
         Machine.DIRCUR = 1
-        Machine.CONTROLMODE = 30
+        Machine.CONTROLMODE = Machine.CM_JOG
         Machine.STANDBY = False
         btnJogLH.Enabled = True
     End Sub
@@ -418,7 +418,7 @@ Public Class ControllerUI
     Private Sub btnJogRH_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btnJogRH.MouseUp
         Gauge1.Caption = ""
         Machine.ALLSTOP()
-        Machine.CONTROLMODE = 10
+        Machine.CONTROLMODE = Machine.CM_FORWARD
         Machine.STANDBY = True
 
         If Machine.MACHINEID > 2 Then

@@ -111,7 +111,7 @@ Module Machine
         ' machine is treated as gone and the state returns to standby.
         If TIMEOUT > 10 Then
             MACHINEID = 0
-            STATUS = 0
+            STATUS = ST_STOPPED
             COUNT = 0
             MACHINEDATA = ""
             ALLSTOP()
@@ -185,7 +185,7 @@ Module Machine
             ' case of its step.
             CONTROLMODE = Int(CONTROLMODE / 10) * 10
             ' Repeats the stop command every 20 ticks while in standby.
-            If STOPTIME Mod CM_REVERSE = 0 Then ALLSTOP()
+            If STOPTIME Mod 20 = 0 Then ALLSTOP()
             STATUSSTRING = "Connected to " & GetMachineName()
         Else
             If DELAY > 0 Then Exit Sub
@@ -221,14 +221,14 @@ Module Machine
                 ' with right hand. After SETPTATTEMPTS stalls, SETPT rises by half of LIMITINCR
                 ' (25 in EXER), capped at LIMIT.
                 Case CM_BREAK
-                    If DIROPER <> CM_BREAK Then
+                    If DIROPER <> 0 Then
                         CONTROLMODE = CM_FORWARD
                         Exit Sub
                     Else
                         ZEROCOUNT = COUNT
                         If SETPTATTEMPT >= SETPTATTEMPTS Then
                             SETPT += LIMITINCR / 2
-                            SETPTATTEMPT = CM_BREAK
+                            SETPTATTEMPT = 0
                         End If
                         If SETPT > LIMIT Then SETPT = LIMIT
                         SETADCLIMIT(SETPT)
@@ -267,13 +267,13 @@ Module Machine
                         End If
                     End If
                 Case CM_FORWARD
-                    If DIROPER = CM_BREAK Then
+                    If DIROPER = 0 Then
                         CONTROLMODE = CM_BREAK
                         Exit Sub
                     End If
                     If SETPTATTEMPT >= SETPTATTEMPTS Then
                         SETPT += LIMITINCR / 2
-                        SETPTATTEMPT = CM_BREAK
+                        SETPTATTEMPT = 0
                     End If
                     If SETPT > LIMIT Then SETPT = LIMIT
                     If MODE = "MAN" Then SETPT = LIMIT
@@ -319,7 +319,7 @@ Module Machine
                 ' Reversal always runs at full LIMIT. It uses the long distance only after a stall
                 ' at LIMIT.
                 Case CM_REVERSE
-                    If DIROPER = CM_BREAK Then
+                    If DIROPER = 0 Then
                         CONTROLMODE = CM_FORWARD
                         Exit Sub
                     End If
@@ -479,7 +479,7 @@ Module Machine
         LIMIT = Settings.DefaultLimit
         On Error GoTo Error_Handler
         ALLOWLIMITINCR = False
-        CONTROLMODE = 0
+        CONTROLMODE = CM_BREAK
         COUNTMAX = 0
         COUNTMIN = 0
         CPT = 1
