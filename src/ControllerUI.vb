@@ -99,7 +99,7 @@ Public Class ControllerUI
 
 #End Region
 
-    Private Sub cController_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub ControllerUI_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         With btnTorque
             .Left = 0
             .Top = 0

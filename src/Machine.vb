@@ -99,7 +99,7 @@ Module Machine
         Static LASTCOUNT As Integer
         Dim i As Integer
         Dim j As Integer
-        Dim _Max As Integer
+        Dim peak As Integer
         Static TRQSUM(15) As Integer
         ReadSerialPort()
         COUNTING = Not (COUNT = LASTCOUNT)
@@ -307,10 +307,10 @@ Module Machine
                             SETPTCOUNT = COUNT
                             SETPTATTEMPT = 0
                             For j = 0 To UBound(TRQSUM)
-                                If TRQSUM(j) > _Max Then _Max = TRQSUM(j)
+                                If TRQSUM(j) > peak Then peak = TRQSUM(j)
                             Next
                             If MODE <> "MAN" Then
-                                If SETPT > _Max + LIMITINCR * 1.25 Then SETPT -= LIMITINCR * 0.5
+                                If SETPT > peak + LIMITINCR * 1.25 Then SETPT -= LIMITINCR * 0.5
                                 If SETPT < 50 Then SETPT = 50
                                 If LIMIT > SETPT + LIMITINCR * 2 Then LIMIT -= LIMITINCR
                             End If
@@ -449,7 +449,7 @@ Module Machine
         DIRCUR = d
         STOPPED = False
     End Sub
-    Private h As Integer
+    Private LASTLIMITSEND As Integer
     ''' <summary>
     ''' Converts torque into ADC units with a margin. Example for machine 1: (200+35+75)/2 = 155.
     ''' ADCLIMIT is always updated, but it is sent at most once per 100 ms, and calls inside that
@@ -462,9 +462,9 @@ Module Machine
             Case 3, 4, 5 'HD,SD,TM-6
                 ADCLIMIT = CInt((setpt + 50) / Machine.K)
         End Select
-        If Math.Abs((Environment.TickCount - h)) > 100 Then
+        If Math.Abs((Environment.TickCount - LASTLIMITSEND)) > 100 Then
             SerialPort_Send("L" & ADCLIMIT & "$")
-            h = Environment.TickCount
+            LASTLIMITSEND = Environment.TickCount
         End If
     End Sub
     Public Sub RESETCOUNT()
