@@ -365,10 +365,7 @@ Public Class ControllerUI
     End Sub
 
     Private Sub picLimit_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picLimitUp.MouseDown, picLimitDn.MouseDown
-        Dim x As PictureBox
-        x = CType(sender, PictureBox)
-
-        x.BackColor = Color.Gray
+        CType(sender, PictureBox).BackColor = Color.Gray
         ' Disabling and then enabling restarts the 2 s countdown, so the panel stays while it is
         ' being used.
         Timer2.Enabled = False
@@ -376,10 +373,7 @@ Public Class ControllerUI
     End Sub
 
     Private Sub picLimit_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picLimitUp.MouseUp, picLimitDn.MouseUp
-        Dim x As PictureBox
-
-        x = CType(sender, PictureBox)
-        x.BackColor = Color.White
+        CType(sender, PictureBox).BackColor = Color.White
     End Sub
 
 #End Region

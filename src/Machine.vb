@@ -127,48 +127,48 @@ Module Machine
             Case 0
                 MAXLIMIT = 200
                 CPT = 1
-                Machine.K = 1
+                K = 1
                 TRQ = 0
             Case 1
                 MAXLIMIT = 750
                 CPT = 10.8
-                Machine.K = 2
-                TRQ = (Math.Abs(ADC1 - ADC2) - ADCZT) * Machine.K
+                K = 2
+                TRQ = (Math.Abs(ADC1 - ADC2) - ADCZT) * K
             Case 2, 6
                 MAXLIMIT = 750
                 CPT = 43.2
-                Machine.K = 2
+                K = 2
                 If MODE = "ERVX" Then
                     MAXLIMIT = 2500
                     ' A negative CPT flips the sign of every COUNT / CPT turn value.
                     CPT = -144
-                    Machine.K = 6.6
+                    K = 6.6
                 End If
-                TRQ = (Math.Abs(ADC1 - ADC2) - ADCZT) * Machine.K
+                TRQ = (Math.Abs(ADC1 - ADC2) - ADCZT) * K
             Case 3
                 MAXLIMIT = 2500
                 CPT = 50
-                Machine.K = 2.4
+                K = 2.4
                 If STATUS = ST_RUNNING Then
-                    TRQ = (ADC1 - ADC2) * Machine.K
+                    TRQ = (ADC1 - ADC2) * K
                 Else
                     TRQ = 0
                 End If
             Case 4
                 MAXLIMIT = 1500
                 CPT = 50
-                Machine.K = 1.68
+                K = 1.68
                 If STATUS = ST_RUNNING Then
-                    TRQ = (ADC1 - ADC2) * Machine.K
+                    TRQ = (ADC1 - ADC2) * K
                 Else
                     TRQ = 0
                 End If
             Case 5
                 MAXLIMIT = 2500
                 CPT = 100
-                Machine.K = 3
+                K = 3
                 If STATUS = ST_RUNNING Then
-                    TRQ = (ADC1 - ADC2) * Machine.K
+                    TRQ = (ADC1 - ADC2) * K
                 Else
                     TRQ = 0
                 End If
@@ -202,17 +202,17 @@ Module Machine
                 Exit Sub
             End If
             If COUNTING And TRQ = 0 Then
-                TRQ = CInt((TRQ + (Rnd() * 15)))
+                TRQ = CInt(TRQ + Rnd() * 15)
             End If
             INSUFTRQ = False
             ' TRQSUM keeps the peak torque per tenth of a turn, modulo 15. Example: COUNT=540,
             ' CPT=10.8 gives 500 mod 15 = 5. Clearing the next slot in the direction of travel
             ' leaves roughly the last 1.4 turns of peaks.
-            i = Math.Abs((((COUNT / CPT) * 10) Mod 15))
+            i = Math.Abs((COUNT / CPT * 10) Mod 15)
             If TRQ > TRQSUM(i) Then
                 TRQSUM(i) = TRQ
             End If
-            i = Math.Abs(((((COUNT / CPT) * 10) + DIRCUR) Mod 15))
+            i = Math.Abs((COUNT / CPT * 10 + DIRCUR) Mod 15)
             TRQSUM(i) = 0
             ' The tens digit selects the step. The +1 case watches a motion that the step itself
             ' started.
@@ -458,11 +458,11 @@ Module Machine
     Private Sub SETADCLIMIT(ByVal setpt As Integer)
         Select Case MACHINEID
             Case 1, 2, 6 'ERV-750
-                ADCLIMIT = CInt((setpt + ADCZT + 75) / Machine.K)
+                ADCLIMIT = CInt((setpt + ADCZT + 75) / K)
             Case 3, 4, 5 'HD,SD,TM-6
-                ADCLIMIT = CInt((setpt + 50) / Machine.K)
+                ADCLIMIT = CInt((setpt + 50) / K)
         End Select
-        If Math.Abs((Environment.TickCount - LASTLIMITSEND)) > 100 Then
+        If Math.Abs(Environment.TickCount - LASTLIMITSEND) > 100 Then
             SerialPort_Send("L" & ADCLIMIT & "$")
             LASTLIMITSEND = Environment.TickCount
         End If

@@ -23,7 +23,7 @@ Public Class TurnGauge
     ReadOnly Property TotalTurns() As Decimal
         Get
             ' A zero CPT reports no turns instead of dividing.
-            If Machine.CPT = 0.0! Then
+            If Machine.CPT = 0 Then
                 Return 0
             Else
                 Return FormatNumber((Machine.COUNTMAX - Machine.COUNTMIN) / Machine.CPT, 1)
